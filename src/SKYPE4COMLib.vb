@@ -127,3 +127,43 @@ Public Delegate Sub _ISkypeEvents_AttachmentStatusEventHandler(<Global.System.Ru
 Public Delegate Sub _ISkypeEvents_MessageStatusEventHandler(<Global.System.Runtime.InteropServices.InAttribute(),  _
                                                             Global.System.Runtime.InteropServices.MarshalAsAttribute(Global.System.Runtime.InteropServices.UnmanagedType.Interface)> ByVal pMessage As ChatMessage,  _
                                                            <Global.System.Runtime.InteropServices.InAttribute()> ByVal Status As TChatMessageStatus)
+
+<Global.System.Runtime.InteropServices.ComImportAttribute(),  _
+ Global.System.Runtime.InteropServices.GuidAttribute("838731B0-88E7-4BED-81DC-B35CA8433341"),  _
+ Global.System.Runtime.InteropServices.TypeIdentifierAttribute()>  _
+Public Interface Client
+    Inherits IClient
+End Interface
+
+<Global.System.Runtime.InteropServices.ComImportAttribute(),  _
+ Global.System.Runtime.InteropServices.GuidAttribute("4CFF5C70-3C95-4566-824A-FA164586D535"),  _
+ Global.System.Runtime.InteropServices.TypeIdentifierAttribute()>  _
+Public Interface ChatMessage
+    Inherits IChatMessage
+End Interface
+
+<Global.System.Runtime.InteropServices.TypeIdentifierAttribute("03282b5d-b38f-469d-849a-09b0a7f4881b", "SKYPE4COMLib._ISkypeEvents_Event")>  _
+Public Interface _ISkypeEvents_Event
+    
+    Event AttachmentStatus As _ISkypeEvents_AttachmentStatusEventHandler
+    
+    Event MessageStatus As _ISkypeEvents_MessageStatusEventHandler
+End Interface
+
+<Global.System.Runtime.InteropServices.ComImportAttribute(),  _
+ Global.System.Runtime.InteropServices.GuidAttribute("B1878BFE-53D3-402E-8C86-190B19AF70D5"),  _
+ Global.System.Runtime.InteropServices.TypeIdentifierAttribute()>  _
+Public Interface Skype
+    Inherits ISkype, _ISkypeEvents_Event
+End Interface
+
+''' <summary>
+''' The library's GUIDs of the two collections are not known here; the program only walks them.
+''' </summary>
+Public Interface UserCollection
+    Inherits Global.System.Collections.IEnumerable
+End Interface
+
+Public Interface ChatCollection
+    Inherits Global.System.Collections.IEnumerable
+End Interface
