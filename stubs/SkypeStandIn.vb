@@ -12,6 +12,7 @@ Public Class SkypeStandIn
 
     Private ReadOnly home As String = If(Environment.GetEnvironmentVariable("SKYPE_STANDIN_HOME"), Path.Combine(Path.GetTempPath(), "standin"))
     Private ReadOnly own As String = If(Environment.GetEnvironmentVariable("SKYPE_STANDIN_USER"), Environment.UserName)
+    Private ReadOnly ownFolder As String = Path.Combine(home, own)
     Private ReadOnly chatNames As New List(Of String)
     Private WithEvents inbox As New Timer With {.Interval = 500}
     Private lastId As Integer
@@ -26,12 +27,12 @@ Public Class SkypeStandIn
 
     Public ReadOnly Property IsRunning As Boolean Implements IClient.IsRunning
         Get
-            Return Directory.Exists(Path.Combine(home, own))
+            Return Directory.Exists(ownFolder)
         End Get
     End Property
 
     Public Sub Start(Optional Minimized As Boolean = False, Optional Nosplash As Boolean = False) Implements IClient.Start
-        Directory.CreateDirectory(Path.Combine(home, own))
+        Directory.CreateDirectory(ownFolder)
     End Sub
 
     Public Sub Attach(Optional Protocol As Integer = 5, Optional Wait As Boolean = True) Implements ISkype.Attach
@@ -57,7 +58,7 @@ Public Class SkypeStandIn
     End Function
 
     Private Sub inbox_Tick(sender As Object, e As EventArgs) Handles inbox.Tick
-        For Each f In Directory.GetFiles(Path.Combine(home, own))
+        For Each f In Directory.GetFiles(ownFolder)
             Dim parts = File.ReadAllText(f).Split({vbLf}, 2, StringSplitOptions.None)
             File.Delete(f)
             Dim from = parts(0).TrimEnd(vbCr)
